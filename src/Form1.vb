@@ -1293,9 +1293,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Aborts the worker threads, closes the device and exits the application. Any exception from
-    ''' Abort, such as the one raised while a thread field is still Nothing, is swallowed so the
-    ''' device is still closed.
+    ''' Aborts the worker threads and closes the device; the program ends as its main window closes.
+    ''' Any exception from Abort, such as the one raised while a thread field is still Nothing, is
+    ''' swallowed so the device is still closed.
     ''' </summary>
     Private Sub Form1_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim ret As Long
@@ -1306,7 +1306,6 @@ Public Class Form1
         End Try
 
         ret = ExcellaFunctions.MTMICRCloseDevice(ExcellaFunctions.ExcellaDeviceName)
-        Application.Exit()
     End Sub
     ''' <summary>
     ''' Shows the clicked front image and derives its back image from the file name. It takes the
