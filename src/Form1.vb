@@ -517,13 +517,13 @@ Public Class Form1
                                 ' this call; ImageSize already holds it.
                                 ReturnCode = ExcellaFunctions.MTMICRGetIndexValue(mtDocInfo.ToString(), "ImageInfo", "ImageURL", i, mtValue, mtValueSize)
                                 strCheckName = mtValue.ToString
+                                strCheckName = strCheckName.Substring(8)
 
                                 ReturnCode = ExcellaFunctions.MTMICRGetImage(ExcellaFunctions.ExcellaDeviceName, mtValue.ToString(), image, ImageSize)
                                 CreateFolders()
                                 If ReturnCode = 0 Then
-                                    ' On this path the full URL text is appended after the count,
-                                    ' unlike FinishProcess, which drops its first eight
-                                    ' characters.
+                                    ' As in FinishProcess, the URL without its first eight
+                                    ' characters follows the count.
                                     Dim sSavePath As String = MDXPath & "\" & txtCheckCount.Text & "_" & strCheckName
                                     System.IO.File.WriteAllBytes(sSavePath, image)
 
@@ -732,7 +732,6 @@ Public Class Form1
                     ' status query, ends the loop.
                     ret = ExcellaFunctions.MTMICRProcessCheck(ExcellaFunctions.ExcellaDeviceName, mtOptions.ToString, mtDocInfo, mtDocInfoBuffSize)
                     If ret = 0 Then
-                        txtCheckCount.Text += 1
                         FinishProcess()
                     End If
                     docState = checkState(1)
@@ -755,7 +754,6 @@ Public Class Form1
 
 
                 If ret = 0 Then
-                    txtCheckCount.Text += 1
                     FinishProcess()
                 End If
             ElseIf rbSingleChk.Checked Then
@@ -769,7 +767,6 @@ Public Class Form1
 
 
                 If ret = 0 Then
-                    txtCheckCount.Text += 1
                     FinishProcess()
                 End If
 
@@ -800,7 +797,6 @@ Public Class Form1
 
 
                 If ret = 0 Then
-                    txtCheckCount.Text += 1
                     FinishProcess()
 
 
@@ -1053,10 +1049,11 @@ Public Class Form1
         End If
     End Sub
     ''' <summary>
-    ''' Handles a finished check read and checks the return code stored in mtDocInfo. On 0 it clears
-    ''' and fills the four MICR labels. Then, for each requested image, it reads the size and URL,
-    ''' downloads the image into image, saves it under the count and URL name and shows the first
-    ''' two. On a non-zero code it shows the return message and code instead.
+    ''' Handles a finished check read and checks the return code stored in mtDocInfo. On 0 it counts
+    ''' the check in txtCheckCount and clears and fills the four MICR labels. Then, for each
+    ''' requested image, it reads the size and URL, downloads the image into image, saves it under
+    ''' the count and URL name and shows the first two. On a non-zero code it shows the return
+    ''' message and code instead.
     ''' </summary>
     Private Sub FinishProcess()
         Dim i As Integer
@@ -1069,6 +1066,7 @@ Public Class Form1
         ReturnCode = ExcellaFunctions.MTMICRGetValue(mtDocInfo.ToString(), "CommandStatus", "ReturnCode", mtValue, mtValueSize)
         ReturnCode = CInt(mtValue.ToString)
         If ReturnCode = 0 Then
+            txtCheckCount.Text += 1
 
             Label4.Text = ""
             Label5.Text = ""
