@@ -22,6 +22,10 @@ Friend Module Harness
         Return folder
     End Function
 
+    Function Read(window As Global.MDXDemo.Form1) As String()
+        Return {window.Label4.Text, window.Label5.Text, window.Label6.Text, window.Label7.Text}
+    End Function
+
     Function ImageFolder(name As String) As String
         Return IO.Path.Combine(Application.StartupPath, name)
     End Function
@@ -45,7 +49,8 @@ Friend Module Harness
     End Sub
 
     ''' <summary>
-    ''' Runs body on a UI thread of its own with the main window shown, then closes the window.
+    ''' Runs body on a UI thread of its own with the main window made and shown as the program
+    ''' makes it, its My.Forms default instance, then closes the window.
     ''' </summary>
     Sub WithWindow(body As Action(Of Global.MDXDemo.Form1))
         OnUiThread(Sub()
@@ -60,10 +65,15 @@ Friend Module Harness
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Runs body on a thread of its own, as the program's UI thread, and rethrows its failure.
+    ''' </summary>
     Sub OnUiThread(body As Action)
         Dim failure As Exception = Nothing
         Dim ui As New Threading.Thread(Sub()
                                            Try
+                                               ' A fault in a handler fails the test instead of opening Mono's error dialog.
+                                               Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
                                                body()
                                            Catch ex As Exception
                                                failure = ex
