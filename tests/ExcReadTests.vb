@@ -1,11 +1,4 @@
 Public Class ExcReadTests
-    Private Shared Function ExcWithTwoChecks() As String
-        Dim devices As String = NewDevices("EXCELLA_1")
-        PutDocument(devices, "EXCELLA_1/AutoFeeder", "check1", "T021000021T 123456789U 1001", "FRONT", "BACK")
-        PutDocument(devices, "EXCELLA_1/AutoFeeder", "check2", "U004417U T011000015T 5551D23U", "FRONT", "BACK")
-        Return devices
-    End Function
-
     <Fact>
     Public Sub AllChecksReadsEveryCheckInTheFeederAndSavesItsImages()
         ExcWithTwoChecks()

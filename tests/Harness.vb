@@ -22,6 +22,7 @@ Friend Module Harness
         Return folder
     End Function
 
+    ''' <summary>The four MICR labels of the Check Data tab.</summary>
     Function Read(window As Global.MDXDemo.Form1) As String()
         Return {window.Label4.Text, window.Label5.Text, window.Label6.Text, window.Label7.Text}
     End Function
@@ -33,6 +34,15 @@ Friend Module Harness
     Function SavedImages(name As String) As String()
         Return IO.Directory.GetFiles(ImageFolder(name)).Select(Function(file) IO.Path.GetFileName(file)).OrderBy(Function(file) file).ToArray()
     End Function
+
+    ''' <summary>
+    ''' Lays out EXCELLA_1 with two checks in its AutoFeeder.
+    ''' </summary>
+    Sub ExcWithTwoChecks()
+        Dim devices As String = NewDevices("EXCELLA_1")
+        PutDocument(devices, "EXCELLA_1/AutoFeeder", "check1", "T021000021T 123456789U 1001", "FRONT", "BACK")
+        PutDocument(devices, "EXCELLA_1/AutoFeeder", "check2", "U004417U T011000015T 5551D23U", "FRONT", "BACK")
+    End Sub
 
     ''' <summary>
     ''' Puts a document into a feeder: NAME.txt holding text, and a blank image for each side.

@@ -1,14 +1,7 @@
 Public Class WindowTests
-    Private Shared Function ExcWithCheck() As String
-        Dim devices As String = NewDevices("EXCELLA_1")
-        PutDocument(devices, "EXCELLA_1/AutoFeeder", "check1", "T021000021T 123456789U 1001", "FRONT", "BACK")
-        PutDocument(devices, "EXCELLA_1/AutoFeeder", "check2", "T021000021T 123456789U 1002", "FRONT", "BACK")
-        Return devices
-    End Function
-
     <Fact>
     Public Sub ResetWithOkZeroesTheCountAndDeletesTheFamilysImages()
-        ExcWithCheck()
+        ExcWithTwoChecks()
         WithWindow(Sub(window)
                        Connect(window, "EXCELLA_1")
                        window.rbSingleChk.Checked = True
@@ -23,12 +16,12 @@ Public Class WindowTests
 
     <Fact>
     Public Sub ResetCountWithCancelZeroesTheCountAndKeepsTheImages()
-        ExcWithCheck()
+        ExcWithTwoChecks()
         WithWindow(Sub(window)
                        Connect(window, "EXCELLA_1")
                        window.rbSingleChk.Checked = True
                        window.Button3.PerformClick()
-                       Dim answer As DialogAnswer = AnswerMessage(DialogResult.Cancel)
+                       AnswerMessage(DialogResult.Cancel)
                        window.ResetCountToolStripMenuItem.PerformClick()
                        Assert.Equal("0", window.txtCheckCount.Text)
                        Assert.Equal({"1_check1_BACK2.JPG", "1_check1_FRONT1.JPG"}, SavedImages("EXCImage"))
@@ -41,7 +34,7 @@ Public Class WindowTests
     ''' </summary>
     Private Shared Function OptionsAfterConfiguring(code As String) As String
         Dim options As String = Nothing
-        ExcWithCheck()
+        ExcWithTwoChecks()
         WithWindow(Sub(window)
                        Connect(window, "EXCELLA_1")
                        Dim answer As New DialogAnswer(Sub(dialog)
