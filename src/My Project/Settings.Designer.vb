@@ -1,10 +1,10 @@
 Namespace My
 
     ''' <summary>
-    ''' The user settings that Form1 reads. Their defaults stand in app.config, and a user changes
-    ''' them in MDXDemo.exe.config. iNumImages is the image count minus one; the four image types
-    ''' index Form1's fileType, imageColor, resolution and compression arrays (0 to 5); iTiming is
-    ''' in milliseconds.
+    ''' The application settings that Form1 reads. Their defaults stand in app.config, and a user
+    ''' changes them in MDXDemo.exe.config. iNumImages is the image count minus one; the four image
+    ''' types index Form1's fileType, imageColor, resolution and compression arrays (0 to 5); iTiming
+    ''' is in milliseconds.
     ''' </summary>
     Partial Friend NotInheritable Class MySettings
         Inherits Global.System.Configuration.ApplicationSettingsBase
@@ -17,42 +17,42 @@ Namespace My
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("1")> _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("1")> _
         Public ReadOnly Property iNumImages() As Integer
             Get
                 Return CType(Me("iNumImages"), Integer)
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
         Public ReadOnly Property iFrontImageType() As Integer
             Get
                 Return CType(Me("iFrontImageType"), Integer)
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
         Public ReadOnly Property iBackImageType() As Integer
             Get
                 Return CType(Me("iBackImageType"), Integer)
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
         Public ReadOnly Property iFrontImageType2() As Integer
             Get
                 Return CType(Me("iFrontImageType2"), Integer)
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("0")> _
         Public ReadOnly Property iBackImageType3() As Integer
             Get
                 Return CType(Me("iBackImageType3"), Integer)
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("500")> _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("500")> _
         Public ReadOnly Property iTiming() As Integer
             Get
                 Return CType(Me("iTiming"), Integer)
