@@ -531,9 +531,9 @@ Public Class Form1
                                     ' (backs) to the lower. With four images, the third and fourth
                                     ' replace the first two.
                                     If i Mod 2 <> 0 Then
-                                        PictureBox1.ImageLocation = sSavePath
+                                        PictureBox1.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(image))
                                     Else
-                                        PictureBox2.ImageLocation = sSavePath
+                                        PictureBox2.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(image))
                                     End If
                                 End If
                             End If
@@ -1123,9 +1123,9 @@ Public Class Form1
                             ' lower; images 3 and 4 are saved but not displayed.
                             If i < 3 Then
                                 If i Mod 2 <> 0 Then
-                                    PictureBox1.ImageLocation = sSavePath
+                                    PictureBox1.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(image))
                                 Else
-                                    PictureBox2.ImageLocation = sSavePath
+                                    PictureBox2.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(image))
                                 End If
                                 ' Update and DoEvents repaint the boxes at once. The read runs on
                                 ' the UI thread, so otherwise the screen would not change until it

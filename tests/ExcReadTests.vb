@@ -8,8 +8,8 @@ Public Class ExcReadTests
                        Assert.Equal("2", window.txtCheckCount.Text)
                        Assert.Equal({"MICRRAW: U004417U T011000015T 5551D23U", "MICRTransit: 011000015", "MICRAcct: 5551-23", "MICRSerNum: 004417"}, Read(window))
                        Assert.Equal({"1_check1_BACK2.JPG", "1_check1_FRONT1.JPG", "2_check2_BACK2.JPG", "2_check2_FRONT1.JPG"}, SavedImages("EXCImage"))
-                       Assert.EndsWith("2_check2_FRONT1.JPG", window.PictureBox1.ImageLocation)
-                       Assert.EndsWith("2_check2_BACK2.JPG", window.PictureBox2.ImageLocation)
+                       Assert.NotNull(window.PictureBox1.Image)
+                       Assert.NotNull(window.PictureBox2.Image)
                    End Sub)
     End Sub
 
