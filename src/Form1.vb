@@ -741,8 +741,9 @@ Public Class Form1
 
                 ' Waits for a check in the manual feeder, calling DoEvents so the form keeps
                 ' repainting. The loop reads checkState(2), the manual feeder state, and has no
-                ' time limit.
-                Do While docState <> "DOCPRESENT"
+                ' time limit; it ends when the status query fails, as it does once the window has
+                ' closed the device.
+                Do While docState <> "DOCPRESENT" And docState <> ""
                     Application.DoEvents()
 
                     docState = checkState(2)
@@ -836,9 +837,9 @@ Public Class Form1
 
             ElseIf readType = "ID" Then
 
-                ' Loops until the ID feeder reports DOCPRESENT. Unlike the manual check loop, it
-                ' does not call DoEvents, so the window does not repaint while waiting.
-                Do While docState <> "DOCPRESENT"
+                ' Waits for a card in the ID feeder in the same way as the manual check loop.
+                Do While docState <> "DOCPRESENT" And docState <> ""
+                    Application.DoEvents()
                     docState = checkState(3)
                 Loop
 
@@ -1361,7 +1362,7 @@ Public Class Form1
     ''' </summary>
     Private Sub ListBox1_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles ListBox1.KeyDown
         If e.KeyValue = Keys.Down Or e.KeyValue = Keys.Up Then
-            If IO.File.Exists(ListBox1.SelectedItem.ToString) Then
+            If ListBox1.SelectedItem IsNot Nothing AndAlso IO.File.Exists(ListBox1.SelectedItem.ToString) Then
                 PictureBox1.ImageLocation = ListBox1.SelectedItem.ToString
                 Dim file2 As String = Application.StartupPath & "\"
                 Dim file1 As String = ListBox1.SelectedItem.ToString

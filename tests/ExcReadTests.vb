@@ -47,6 +47,17 @@ Public Class ExcReadTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTheWindowEndsTheManualWait()
+        Dim devices As String = NewDevices("EXCELLA_1")
+        WithWindow(Sub(window)
+                       Connect(window, "EXCELLA_1")
+                       window.rbManualChk.Checked = True
+                       CloseWhileWaiting(window, devices, "EXCELLA_1/ManualFeeder")
+                       Assert.Empty(SavedImages("EXCImage"))
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyAutoFeederGivesNoChecksPresentAndReadsNothing()
         NewDevices("EXCELLA_1")
         WithWindow(Sub(window)

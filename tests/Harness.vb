@@ -113,6 +113,26 @@ Friend Module Harness
     End Sub
 
     ''' <summary>
+    ''' Clicks PROCCESS CHECK with the feeder empty and closes the window 300 ms into the wait.
+    ''' Should the wait outlast the window, the device is opened again and a document dropped into
+    ''' the feeder 5 s on, so that the read takes it instead of hanging the test.
+    ''' </summary>
+    Sub CloseWhileWaiting(window As Global.MDXDemo.Form1, devices As String, feeder As String)
+        Dim closer As New Timer With {.Interval = 300}
+        AddHandler closer.Tick, Sub()
+                                    closer.Stop()
+                                    window.Close()
+                                End Sub
+        closer.Start()
+        Using fallback As New Threading.Timer(Sub(state)
+                                                  Global.MDXDemo.ExcellaFunctions.MTMICROpenDevice(Global.MDXDemo.ExcellaFunctions.ExcellaDeviceName)
+                                                  PutDocument(devices, feeder, "late", "T021000021T 1U 1", "FRONT", "BACK")
+                                              End Sub, Nothing, 5000, Threading.Timeout.Infinite)
+            window.Button3.PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Keeps the window's messages flowing until condition holds or the time runs out.
     ''' </summary>
     Function PumpUntil(condition As Func(Of Boolean), milliseconds As Integer) As Boolean

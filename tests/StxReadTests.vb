@@ -38,7 +38,7 @@ Public Class StxReadTests
         WithWindow(Sub(window)
                        Connect(window, "STX_1")
                        window.rbID.Checked = True
-                       ' The ID read waits without handling messages, so the card comes from another thread.
+                       ' The card comes 300 ms into the wait.
                        Using feed As New Threading.Timer(Sub(state) PutDocument(devices, "STX_1/IDFeeder", "id1", "", "BACK"), Nothing, 300, Threading.Timeout.Infinite)
                            window.Button3.PerformClick()
                        End Using
@@ -46,6 +46,17 @@ Public Class StxReadTests
                        Assert.True(window.Panel1.Visible)
                        Assert.Equal({"0_id1_BACK1.JPG"}, SavedImages("STXImage"))
                        Assert.EndsWith("0_id1_BACK1.JPG", window.PictureBox4.ImageLocation)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheWindowEndsTheIdWait()
+        Dim devices As String = NewDevices("STX_1")
+        WithWindow(Sub(window)
+                       Connect(window, "STX_1")
+                       window.rbID.Checked = True
+                       CloseWhileWaiting(window, devices, "STX_1/IDFeeder")
+                       Assert.Empty(SavedImages("STXImage"))
                    End Sub)
     End Sub
 

@@ -92,6 +92,16 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub DownInTheEmptyListShowsNothing()
+        NewDevices()
+        WithWindow(Sub(window)
+                       ' The key as the list hands it on, through its KeyDown event.
+                       GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(window.ListBox1, {New KeyEventArgs(Keys.Down)})
+                       Assert.Null(window.PictureBox1.ImageLocation)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ResizingFitsThePictureBoxesToTheGroupBox()
         NewDevices()
         WithWindow(Sub(window)
