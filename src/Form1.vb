@@ -724,7 +724,7 @@ Public Class Form1
             If rbAllChk.Checked Then
                 ' Automation process
                 Do While docState = "DOCPRESENT"
-                    TabControl1.TabIndex = 0
+                    TabControl1.SelectedIndex = 0
 
 
                     ' Reads documents while the auto feeder reports DOCPRESENT, querying the state
@@ -748,7 +748,7 @@ Public Class Form1
 
                     docState = checkState(2)
                 Loop
-                TabControl1.TabIndex = 0
+                TabControl1.SelectedIndex = 0
 
 
                 ret = ExcellaFunctions.MTMICRProcessCheck(ExcellaFunctions.ExcellaDeviceName, mtOptions.ToString, mtDocInfo, mtDocInfoBuffSize)
@@ -760,7 +760,7 @@ Public Class Form1
             ElseIf rbSingleChk.Checked Then
 
                 ' Perform 1 Check read
-                TabControl1.TabIndex = 0
+                TabControl1.SelectedIndex = 0
 
 
                 ' One read from the auto feeder, without checking the feeder state first.
@@ -1483,12 +1483,12 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' With an EXC device, a SelectedIndex of 1 here is set back to 0, which keeps the view on the
-    ''' Check Data tab.
+    ''' With an EXC device, a switch to tab 1 is cancelled, which keeps the view on the Check Data
+    ''' tab.
     ''' </summary>
     Private Sub TabControl1_Selecting(sender As System.Object, e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabControl1.Selecting
-        If iDeviceType = 1 And TabControl1.SelectedIndex = 1 Then
-            TabControl1.SelectedIndex = 0
+        If iDeviceType = 1 And e.TabPageIndex = 1 Then
+            e.Cancel = True
         End If
     
     End Sub
