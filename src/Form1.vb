@@ -139,9 +139,8 @@ Public Class Form1
             ' into it.
             deviceName = Space(64)
             rCode = ExcellaFunctions.MTMICRGetDevice(index, deviceName)
-            Dim cellValue As String = deviceName.ToString
             If rCode <> 6 Then
-                ComboBox1.Items.Add(cellValue)
+                ComboBox1.Items.Add(deviceName)
             End If
         End While
         ' index is one past the last device that answered, so index - 2 is the zero-based position
@@ -157,7 +156,7 @@ Public Class Form1
 
         ' Closes the connected device. An exception from the close is written to the console, and
         ' the label then reflects rCode.
-        Dim rCode As Long = CLng(0)
+        Dim rCode As Long = 0
         Try
             rCode = ExcellaFunctions.MTMICRCloseDevice(ExcellaFunctions.ExcellaDeviceName)
         Catch ex As Exception
@@ -264,12 +263,10 @@ Public Class Form1
     ''' </summary>
     Private Sub displayTimer_Tick(sender As System.Object, e As System.EventArgs) Handles displayTimer.Tick
 
-        Dim iTime As Long = My.Settings.iTiming
-        Dim strAppPath As String = Application.StartupPath.ToString
         Label15.Text = picNum.ToString
-        directory = Application.StartupPath.ToString & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
+        directory = Application.StartupPath & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
 
-        directory2 = Application.StartupPath.ToString & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
+        directory2 = Application.StartupPath & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
 
         If IO.File.Exists(directory) And IO.File.Exists(directory2) Then
             trdProcessCheck = New Thread(AddressOf ThreadProcessCheck)
@@ -294,14 +291,13 @@ Public Class Form1
     Private Sub ThreadProcessCheck(ByVal checkNumber As Object)
 
         Dim iTime As Long = My.Settings.iTiming
-        Dim strAppPath As String = Application.StartupPath.ToString
         Dim picNum As Integer
         ' Val turns the boxed number back into a value. The local picNum hides the field of the
         ' same name.
         picNum = Val(checkNumber)
-        directory = Application.StartupPath.ToString & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
+        directory = Application.StartupPath & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
 
-        directory2 = Application.StartupPath.ToString & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
+        directory2 = Application.StartupPath & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
 
 
         If IO.File.Exists(directory) And IO.File.Exists(directory2) Then
@@ -355,7 +351,6 @@ Public Class Form1
     ''' ReturnCode, so only the last call's result remains.
     ''' </summary>
     Private Sub SetOptions()
-        Dim i As Integer
         mtOptions = New System.Text.StringBuilder(4096)
         mtOptionsBuffSize = 4096
         ReturnCode = ExcellaFunctions.MTMICRSetValue(mtOptions, "Application", "Transfer", "HTTP", mtOptionsBuffSize)
@@ -563,7 +558,6 @@ Public Class Form1
                 mtDocInfo = New System.Text.StringBuilder(4096)
 
                 ReturnCode = ExcellaFunctions.MTMICRProcessCheck(ExcellaFunctions.ExcellaDeviceName, mtOptions.ToString, mtDocInfo, mtDocInfoBuffSize)
-                Dim tmpstr As String = mtDocInfo.ToString
                 If ReturnCode = 0 Then
                     TextBox2.Text = mtDocInfo.ToString
                     Label4.Text = ""
@@ -885,8 +879,6 @@ Public Class Form1
     ''' </summary>
     Private Sub FinishProcess2()
 
-        Dim ReadFlag As Boolean = False
-
 
         Panel1.Visible = False
         txtTrack1.Text = ""
@@ -946,7 +938,6 @@ Public Class Form1
 
 
         Dim sState As System.Text.StringBuilder = New System.Text.StringBuilder(128)
-        Dim sValue As String
         mtValueSize = 1028
 
 
@@ -955,7 +946,6 @@ Public Class Form1
         ReturnCode = ExcellaFunctions.MTMICRQueryInfo(ExcellaFunctions.ExcellaDeviceName, "DeviceStatus", mtValue, mtValueSize)
 
 
-        sValue = mtValue.ToString
         If ReturnCode = 0 Then
             Select Case devType
                 Case 1 'Excella
@@ -1044,9 +1034,8 @@ Public Class Form1
         Else
             mtValueSize = 4096
             mtValue = New System.Text.StringBuilder(4096)
-            Dim sTempStr As String = CStr(ExcellaFunctions.MTMICRGetValue(mtDocInfo.ToString(), "CommandStatus", "ReturnMsg", mtValue, mtValueSize))
-            sTempStr = mtValue.ToString
-            MsgBox(sTempStr & vbCrLf & "Error Code: " & CStr(ReturnCode), , "Error")
+            ExcellaFunctions.MTMICRGetValue(mtDocInfo.ToString(), "CommandStatus", "ReturnMsg", mtValue, mtValueSize)
+            MsgBox(mtValue.ToString & vbCrLf & "Error Code: " & ReturnCode, , "Error")
         End If
     End Sub
     ''' <summary>
@@ -1143,9 +1132,8 @@ Public Class Form1
         Else
             mtValueSize = 4096
             mtValue = New System.Text.StringBuilder(4096)
-            Dim sTempStr As String = CStr(ExcellaFunctions.MTMICRGetValue(mtDocInfo.ToString(), "CommandStatus", "ReturnMsg", mtValue, mtValueSize))
-            sTempStr = mtValue.ToString
-            MsgBox(sTempStr & vbCrLf & "Error Code: " & CStr(ReturnCode), , "Error")
+            ExcellaFunctions.MTMICRGetValue(mtDocInfo.ToString(), "CommandStatus", "ReturnMsg", mtValue, mtValueSize)
+            MsgBox(mtValue.ToString & vbCrLf & "Error Code: " & ReturnCode, , "Error")
         End If
     End Sub
 
@@ -1168,7 +1156,6 @@ Public Class Form1
         Dim b As System.Text.StringBuilder
         Dim bSize As Long
         Dim fileName As String
-        Dim sPicPath As String
         Dim file2 As String = Nothing
         Dim file1 As String = Nothing
         ListBox1.Items.Clear()
@@ -1201,10 +1188,8 @@ Public Class Form1
         ' The status text is read into a and the AutoFeeder value is parsed from it into b. file1
         ' is set only when that parse succeeds.
         ret = ExcellaFunctions.MTMICRQueryInfo(ExcellaFunctions.ExcellaDeviceName, "DeviceStatus", a, aSize)
-        sPicPath = a.ToString()
 
-        ret = ExcellaFunctions.MTMICRGetValue(sPicPath, "DeviceStatus", "AutoFeeder", b, bSize)
-        fileName = b.ToString()
+        ret = ExcellaFunctions.MTMICRGetValue(a.ToString(), "DeviceStatus", "AutoFeeder", b, bSize)
         If ret = 0 Then
             file1 = b.ToString
         End If
@@ -1322,12 +1307,12 @@ Public Class Form1
 
                 Dim file2 As String = Application.StartupPath & "\"
                 Dim file1 As String = ListBox1.SelectedItem.ToString
-                file1 = file1.Substring(file1.Length - 11, 11).ToString
+                file1 = file1.Substring(file1.Length - 11, 11)
 
                 If file1.Contains("\") Then
-                    file1 = file1.Substring(file1.Length - 5, 5).ToString
+                    file1 = file1.Substring(file1.Length - 5, 5)
                 Else
-                    file1 = file1.Substring(file1.Length - 6, 6).ToString
+                    file1 = file1.Substring(file1.Length - 6, 6)
                 End If
                 file2 = file2 & "BACK" & file1
                 PictureBox2.ImageLocation = file2
@@ -1351,9 +1336,7 @@ Public Class Form1
     ''' txtFMT text.
     ''' </summary>
     Private Sub ProcessConfigurationToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ProcessConfigurationToolStripMenuItem.Click
-        Dim confForm As New System.Windows.Forms.Form
-        confForm = ProcessConfig
-        confForm.ShowDialog()
+        ProcessConfig.ShowDialog()
     End Sub
 
     ''' <summary>
@@ -1366,12 +1349,12 @@ Public Class Form1
                 PictureBox1.ImageLocation = ListBox1.SelectedItem.ToString
                 Dim file2 As String = Application.StartupPath & "\"
                 Dim file1 As String = ListBox1.SelectedItem.ToString
-                file1 = file1.Substring(file1.Length - 11, 11).ToString
+                file1 = file1.Substring(file1.Length - 11, 11)
 
                 If file1.Contains("\") Then
-                    file1 = file1.Substring(file1.Length - 5, 5).ToString
+                    file1 = file1.Substring(file1.Length - 5, 5)
                 Else
-                    file1 = file1.Substring(file1.Length - 6, 6).ToString
+                    file1 = file1.Substring(file1.Length - 6, 6)
                 End If
                 file2 = file2 & "BACK" & file1
                 PictureBox2.ImageLocation = file2
@@ -1384,9 +1367,7 @@ Public Class Form1
     ''' Shows the About form modally.
     ''' </summary>
     Private Sub AboutToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AboutToolStripMenuItem.Click
-        Dim confForm As New System.Windows.Forms.Form
-        confForm = About
-        confForm.ShowDialog()
+        About.ShowDialog()
     End Sub
 
   
@@ -1499,12 +1480,10 @@ Public Class Form1
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim ret As Long
-        Dim rSize As Integer = 4096
         Dim rCode As Integer = 1028
-        Dim str As String = TextBox1.Text
         Dim Response As System.Text.StringBuilder = New System.Text.StringBuilder(rCode)
 
-        ret = ExcellaFunctions.MTMICRSendCommand(ExcellaFunctions.ExcellaDeviceName, str, Response, rCode)
+        ret = ExcellaFunctions.MTMICRSendCommand(ExcellaFunctions.ExcellaDeviceName, TextBox1.Text, Response, rCode)
         TextBox2.Text = Response.ToString
         Label13.Text = Response.ToString
     End Sub
