@@ -23,12 +23,12 @@ Public Class Form1
     ''' Front image path. displayTimer_Tick builds it, and ThreadProcessCheck rebuilds it and sets
     ''' it to Nothing, so the timer and a background thread both write this field.
     ''' </summary>
-    Dim directory As String
+    Dim frontImagePath As String
     ''' <summary>
     ''' Back image path, shared between displayTimer_Tick and ThreadProcessCheck in the same way as
-    ''' directory.
+    ''' frontImagePath.
     ''' </summary>
-    Dim directory2 As String
+    Dim backImagePath As String
     ''' <summary>
     ''' Signature that AddToList uses to re-invoke itself on the UI thread.
     ''' </summary>
@@ -72,8 +72,8 @@ Public Class Form1
     ''' </summary>
     Dim mtOptions As System.Text.StringBuilder
     ''' <summary>
-    ''' Document info returned by MTMICRProcessCheck. FinishProcess, FinishProcess2 and
-    ''' FinishProcess3 parse their values out of it.
+    ''' Document info returned by MTMICRProcessCheck. FinishProcess, FinishMSRProcess and
+    ''' FinishIDProcess parse their values out of it.
     ''' </summary>
     Dim mtDocInfo As System.Text.StringBuilder
 
@@ -264,11 +264,11 @@ Public Class Form1
     Private Sub displayTimer_Tick(sender As System.Object, e As System.EventArgs) Handles displayTimer.Tick
 
         Label15.Text = picNum.ToString
-        directory = Application.StartupPath & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
+        frontImagePath = Application.StartupPath & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
 
-        directory2 = Application.StartupPath & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
+        backImagePath = Application.StartupPath & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
 
-        If IO.File.Exists(directory) And IO.File.Exists(directory2) Then
+        If IO.File.Exists(frontImagePath) And IO.File.Exists(backImagePath) Then
             trdProcessCheck = New Thread(AddressOf ThreadProcessCheck)
             ' The number is passed as the thread argument because picNum is incremented right
             ' after this, possibly before the thread runs.
@@ -285,7 +285,7 @@ Public Class Form1
     ''' <summary>
     ''' Background worker that displayTimer_Tick starts for one check number. It rebuilds the two
     ''' paths, points the picture boxes at them, logs the front path through AddToList and then
-    ''' sleeps. It writes the shared directory fields, so a timer tick running at the same moment
+    ''' sleeps. It writes the shared path fields, so a timer tick running at the same moment
     ''' can find them replaced or set to Nothing.
     ''' </summary>
     Private Sub ThreadProcessCheck(ByVal checkNumber As Object)
@@ -295,18 +295,18 @@ Public Class Form1
         ' Val turns the boxed number back into a value. The local picNum hides the field of the
         ' same name.
         picNum = Val(checkNumber)
-        directory = Application.StartupPath & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
+        frontImagePath = Application.StartupPath & "\FRONT" & picNum & "." & fileType(My.Settings.iFrontImageType)
 
-        directory2 = Application.StartupPath & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
+        backImagePath = Application.StartupPath & "\BACK" & picNum & "." & fileType(My.Settings.iBackImageType)
 
 
-        If IO.File.Exists(directory) And IO.File.Exists(directory2) Then
-            PictureBox1.ImageLocation = directory
+        If IO.File.Exists(frontImagePath) And IO.File.Exists(backImagePath) Then
+            PictureBox1.ImageLocation = frontImagePath
             ' AddToList is used for the list because it marshals the update onto the UI thread.
-            Me.AddToList(directory)
-            PictureBox2.ImageLocation = directory2
-            directory = Nothing
-            directory2 = Nothing
+            Me.AddToList(frontImagePath)
+            PictureBox2.ImageLocation = backImagePath
+            frontImagePath = Nothing
+            backImagePath = Nothing
             Application.DoEvents()
             ' The sleep pauses this worker thread, not the timer, for the iTiming setting in
             ' milliseconds.
@@ -630,7 +630,7 @@ Public Class Form1
     ''' Runs on the caller's thread, because Button3_Click calls it directly. It builds the check
     ''' options, then branches on iDeviceType and the selected radio button to read checks, a stripe
     ''' or an ID card. Each successful check read is counted in txtCheckCount, and the document info
-    ''' goes to FinishProcess, FinishProcess2 or FinishProcess3. checkState and the finish methods
+    ''' goes to FinishProcess, FinishMSRProcess or FinishIDProcess. checkState and the finish methods
     ''' share mtValue and ReturnCode, so the order here matters: process, finish, then query the
     ''' state again, which lets each document be parsed before the next status query.
     ''' </summary>
@@ -824,9 +824,9 @@ Public Class Form1
                 ret = ExcellaFunctions.MTMICRProcessCheck(ExcellaFunctions.ExcellaDeviceName, mtOptions.ToString, mtDocInfo, mtDocInfoBuffSize)
 
 
-                ' FinishProcess2 runs whatever ret is, so the track boxes are cleared and refilled
+                ' FinishMSRProcess runs whatever ret is, so the track boxes are cleared and refilled
                 ' from whatever document info came back.
-                FinishProcess2()
+                FinishMSRProcess()
 
 
             ElseIf readType = "ID" Then
@@ -861,7 +861,7 @@ Public Class Form1
 
 
                 If ret = 0 Then
-                    FinishProcess3()
+                    FinishIDProcess()
 
 
                 End If
@@ -877,7 +877,7 @@ Public Class Form1
     ''' lookup returns 0, then switches to the MSR tab. A field whose lookup fails stays empty, so a
     ''' failed read leaves all five blank.
     ''' </summary>
-    Private Sub FinishProcess2()
+    Private Sub FinishMSRProcess()
 
 
         Panel1.Visible = False
@@ -930,11 +930,11 @@ Public Class Form1
 
     ''' <summary>
     ''' Queries the device status and returns the state of one feeder: 1 reads AutoFeeder, 2
-    ''' ManualFeeder, 3 IDFeeder. If the status query fails, or devType is any other number, the
+    ''' ManualFeeder, 3 IDFeeder. If the status query fails, or feeder is any other number, the
     ''' empty sState is returned. Callers compare the result with DOCPRESENT. As a side effect it
     ''' replaces mtValue, mtValueSize and ReturnCode, which the read paths also use.
     ''' </summary>
-    Private Function checkState(ByVal devType As Integer) As String
+    Private Function checkState(ByVal feeder As Integer) As String
 
 
         Dim sState As System.Text.StringBuilder = New System.Text.StringBuilder(128)
@@ -947,7 +947,7 @@ Public Class Form1
 
 
         If ReturnCode = 0 Then
-            Select Case devType
+            Select Case feeder
                 Case 1 'Excella
                     ReturnCode = ExcellaFunctions.MTMICRGetValue(mtValue.ToString, "DeviceStatus", "AutoFeeder", sState, mtValueSize)
                 Case 2
@@ -968,7 +968,7 @@ Public Class Form1
     ''' message box. The loop runs to iNumImages + 1 although the ID options ask for one image, and
     ''' each image found replaces the previous one in the box.
     ''' </summary>
-    Private Sub FinishProcess3()
+    Private Sub FinishIDProcess()
         Dim i As Integer
         mtValueSize = 4096
         mtValue = New System.Text.StringBuilder(4096)
@@ -1151,13 +1151,13 @@ Public Class Form1
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
 
         Dim ret As Integer
-        Dim a As System.Text.StringBuilder
-        Dim aSize As Long
-        Dim b As System.Text.StringBuilder
-        Dim bSize As Long
+        Dim status As System.Text.StringBuilder
+        Dim statusSize As Long
+        Dim autoFeeder As System.Text.StringBuilder
+        Dim autoFeederSize As Long
         Dim fileName As String
-        Dim file2 As String = Nothing
-        Dim file1 As String = Nothing
+        Dim manualFeederState As String = Nothing
+        Dim autoFeederState As String = Nothing
         ListBox1.Items.Clear()
 
         Label4.Text = ""
@@ -1180,27 +1180,27 @@ Public Class Form1
             End If
         Next
 
-        aSize = 4096
-        bSize = 1028
-        a = New System.Text.StringBuilder(4096)
-        b = New System.Text.StringBuilder(1028)
+        statusSize = 4096
+        autoFeederSize = 1028
+        status = New System.Text.StringBuilder(4096)
+        autoFeeder = New System.Text.StringBuilder(1028)
 
-        ' The status text is read into a and the AutoFeeder value is parsed from it into b. file1
-        ' is set only when that parse succeeds.
-        ret = ExcellaFunctions.MTMICRQueryInfo(ExcellaFunctions.ExcellaDeviceName, "DeviceStatus", a, aSize)
+        ' The status text is read into status and the AutoFeeder value is parsed from it into
+        ' autoFeeder. autoFeederState is set only when that parse succeeds.
+        ret = ExcellaFunctions.MTMICRQueryInfo(ExcellaFunctions.ExcellaDeviceName, "DeviceStatus", status, statusSize)
 
-        ret = ExcellaFunctions.MTMICRGetValue(a.ToString(), "DeviceStatus", "AutoFeeder", b, bSize)
+        ret = ExcellaFunctions.MTMICRGetValue(status.ToString(), "DeviceStatus", "AutoFeeder", autoFeeder, autoFeederSize)
         If ret = 0 Then
-            file1 = b.ToString
+            autoFeederState = autoFeeder.ToString
         End If
 
-        file2 = checkState(2)
+        manualFeederState = checkState(2)
 
         trdProcessCheck = New Threading.Thread(AddressOf CheckProcessThread)
 
         ' A read starts if the auto feeder has a document, the Manual choice is selected, or the
         ' device is not EXC. For STX and MDX the feeder test is not used.
-        If file1 = "DOCPRESENT" Or rbManualChk.Checked Or iDeviceType > 1 Then
+        If autoFeederState = "DOCPRESENT" Or rbManualChk.Checked Or iDeviceType > 1 Then
             ' When a single image is requested, the back box loses its border.
             If My.Settings.iNumImages + 1 < 2 Then
                 Me.PictureBox2.BorderStyle = BorderStyle.None
@@ -1221,9 +1221,9 @@ Public Class Form1
     ''' Sets the Enabled state of the Connect and Process buttons to the argument, so False disables
     ''' them.
     ''' </summary>
-    Private Sub enableControls(ByVal disable As Boolean)
-        Button2.Enabled = disable
-        Button3.Enabled = disable
+    Private Sub enableControls(ByVal enable As Boolean)
+        Button2.Enabled = enable
+        Button3.Enabled = enable
     End Sub
 
     ''' <summary>
@@ -1476,14 +1476,15 @@ Public Class Form1
 
     ''' <summary>
     ''' Sends the text in TextBox1 as a raw command and shows the device's reply in TextBox2 and
-    ''' Label13. rCode holds the reply buffer's capacity, 1028, and is passed along with the buffer.
+    ''' Label13. responseSize holds the reply buffer's capacity, 1028, and is passed along with the
+    ''' buffer.
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim ret As Long
-        Dim rCode As Integer = 1028
-        Dim Response As System.Text.StringBuilder = New System.Text.StringBuilder(rCode)
+        Dim responseSize As Integer = 1028
+        Dim Response As System.Text.StringBuilder = New System.Text.StringBuilder(responseSize)
 
-        ret = ExcellaFunctions.MTMICRSendCommand(ExcellaFunctions.ExcellaDeviceName, TextBox1.Text, Response, rCode)
+        ret = ExcellaFunctions.MTMICRSendCommand(ExcellaFunctions.ExcellaDeviceName, TextBox1.Text, Response, responseSize)
         TextBox2.Text = Response.ToString
         Label13.Text = Response.ToString
     End Sub
